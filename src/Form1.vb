@@ -459,7 +459,7 @@ Partial Public Class Form1
     End Sub
 
     Private Function makeLogFileName() As String
-        Dim strThisPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName().CodeBase)
+        Dim strThisPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         ' The name includes the start time to the second, so runs started in different seconds get
         ' separate files.
         Return strThisPath + "\protocol_" + Now().ToString("dd_MM_yyyy_hh_mm_ss") + ".txt"

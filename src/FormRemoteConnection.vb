@@ -299,10 +299,10 @@ Public Class FormRemoteConnection
     ' load remoteConnect Setting
     ' **************************
     Private Sub loadRemoteConnectionSettings()
-        m_remotePortName = settings.GetString("RemoteComPortName")
+        m_remotePortName = [Global].Settings.GetString("RemoteComPortName")
     End Sub
     Private Sub saveRemoteConnectionSettings()
-        settings.SetValue("RemoteComPortName", m_remotePortName)
+        [Global].Settings.SetValue("RemoteComPortName", m_remotePortName)
     End Sub
 
     ' *********

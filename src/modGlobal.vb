@@ -43,6 +43,7 @@ Module modGlobal
             tagDisplayFormat = [Global].Settings.GetInt("TagDisplayFormat")
             beepOnRead = [Global].Settings.GetInt("BeepOnRead")
             comPortName = [Global].Settings.GetString("ComPortName")
+            myRfidReader.PortName = comPortName
             readBeepWavFilename = [Global].Settings.GetString("BeepWav")
             showWarnings = [Global].Settings.GetInt("ShowWarnings")
             ' Any stored value other than 0 or 1 leaves displayMode unchanged.
