@@ -123,7 +123,7 @@ Public Class RFIDReader
                 lines = readNewLines()
             End SyncLock
             For Each line As String In lines
-                Dim tag As TAGINFOPTYPE
+                Dim tag As New TAGINFOPTYPE
                 If Not parseTag(line, tag) OrElse Not m_portOpen Then Continue For
                 m_readCount += 1
                 tag.TagNumberString = tag.Hex
@@ -307,7 +307,7 @@ Public Class RFIDReader
         If Not m_portOpen Then Return Nothing
         Try
             Dim lines() As String = File.ReadAllLines(PortName)
-            Dim tag As TAGINFOPTYPE
+            Dim tag As New TAGINFOPTYPE
             If lines.Length = 0 OrElse Not parseTag(lines(lines.Length - 1), tag) Then Return Nothing
             Return tag.Hex.Substring(4)
         Catch ex As IOException
