@@ -82,6 +82,31 @@ Public Class ReadingTests
     End Sub
 
     <Fact>
+    Public Sub ClearListEmptiesTheRowsAndTheCount()
+        Dim port As String = Nothing
+        Dim form As Form1 = startReading(port)
+        Try
+            AppendTags(port, TAG_999, TAG_NO_ANIMAL)
+            Assert.True(WaitFor(Function() form.ListView1.Items.Count = 2))
+            form.ButtonClear.PerformClick()
+            Assert.Equal(0, form.ListView1.Items.Count)
+            Assert.Equal("Tagnumbers (0)", form.ListView1.Columns(0).Text)
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExitWhileReadingClosesThePortAndTheWindow()
+        Dim port As String = Nothing
+        Dim form As Form1 = startReading(port)
+        Assert.True(myRfidReader.PortOpen)
+        form.MenuItemExit.PerformClick()
+        Assert.False(myRfidReader.PortOpen)
+        Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub MissingPortFileFailsToOpenThePort()
         [Global].Settings.SetValue("ComPortName", Path.Combine(Path.GetTempPath(), "no such port"))
         Dim form As New Form1

@@ -33,6 +33,37 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub ProgramSettingsCreateTheAir300AndAbr200RegistryKeys()
+        Const clientKey As String = "Drivers\USB\LoadClients\7438_{0}\Default\Default\AGRIDENT_CDC"
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Drivers\USB\LoadClients", False)
+        Dim form As New Form1
+        form.Show()
+        Try
+            ' The dialog is modal: a timer clicks the button in it, then cancels it.
+            Dim answered As Integer = 0
+            Using timer As New Timer With {.Interval = 100}
+                AddHandler timer.Tick, Sub()
+                                           Dim dialog As FormSettings = Application.OpenForms.OfType(Of FormSettings).FirstOrDefault()
+                                           If dialog Is Nothing Then Exit Sub
+                                           timer.Stop()
+                                           answered = AnsweringMessageBoxes(Sub() dialog.ButtonRegistrySettingsAir300.PerformClick())
+                                           dialog.DialogResult = DialogResult.Cancel
+                                       End Sub
+                timer.Start()
+                form.MenuItemSettings.PerformClick()
+            End Using
+            Assert.Equal(1, answered)
+            For Each productId As Integer In {8661, 8660}
+                Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(String.Format(clientKey, productId))
+                    Assert.Equal("UsbSerial.dll", key.GetValue("Dll"))
+                End Using
+            Next
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FormatTagnumberGivesEachDisplayFormat()
         Const hex As String = "8000F9C000BC614E"
         Assert.Equal(hex, formatTagnumber(hex, TAGFORMAT_CONSTANTS.TF_HEX))

@@ -1,5 +1,5 @@
 /* Stand-in for coredll.dll, the Windows CE system library, built as libcoredll.so (and
- * libCoreDll.so for the other spelling) so that Mono finds it. It holds only the functions that
+ * libCoreDll.dll.so for the other spelling) so that Mono finds it. It holds only the functions that
  * Air300Demo reaches: Mono's Windows Forms keeps its own message queue, so PeekMessage finds no
  * message waiting, and there is no speaker here, so PlaySound writes the sound's name to
  * standard error. */
