@@ -398,7 +398,11 @@ Partial Public Class Form1
 
     Private Sub show_form_diagnostics()
         stopAllreadings()
-        If Not readerOn(True) Then Exit Sub
+        If Not readerOn(True) Then
+            ' The port may be open although the reader did not answer.
+            readerOff()
+            Exit Sub
+        End If
 
         ' While modeReader is False, the dialog can use the reader and this form ignores tag
         ' events.
@@ -462,7 +466,7 @@ Partial Public Class Form1
         Dim strThisPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         ' The name includes the start time to the second, so runs started in different seconds get
         ' separate files.
-        Return strThisPath + "\protocol_" + Now().ToString("dd_MM_yyyy_hh_mm_ss") + ".txt"
+        Return strThisPath + "\protocol_" + Now().ToString("dd_MM_yyyy_HH_mm_ss") + ".txt"
     End Function
 
     Private Sub showFormAdvancedTags()

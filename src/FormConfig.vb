@@ -125,7 +125,7 @@ Public Class FormConfig
         showCfg()
         ' set operation complete
         Me.Enabled = True
-        If ret = False Then
+        If ret = False And showInfoText Then
             ' not a valid AIR
             MsgBox("failed to read AIR configuration", MsgBoxStyle.Critical)
         End If
@@ -192,6 +192,10 @@ Public Class FormConfig
     ' send the output format
     Private Function sendOutputFormat() As Boolean
         Dim format As Byte
+        ' A format the reader reports that the list lacks selects nothing; the reader keeps it.
+        If ComboBoxOutputFormat.SelectedItem Is Nothing Then
+            Return True
+        End If
         format = CType(ComboBoxOutputFormat.SelectedItem, Mylist).ItemData
         Return myRfidReader.SetCfg(CFG_OUTPUTFORMAT, format, False)
     End Function

@@ -107,15 +107,18 @@ Public Class FormDiagnostics
         If alreadyHere Then Return
 
         alreadyHere = True
-        Select Case CType(air.MsgId, MSG_ID)
-            Case MSG_ID.ID_UANT
-                paint_Uant()
-            Case MSG_ID.ID_RSSI
-                paint_graph_rssi()
-            Case MSG_ID.ID_FDX, MSG_ID.ID_HDX
-                paint_graph()
-        End Select
-        alreadyHere = False
+        Try
+            Select Case CType(air.MsgId, MSG_ID)
+                Case MSG_ID.ID_UANT
+                    paint_Uant()
+                Case MSG_ID.ID_RSSI
+                    paint_graph_rssi()
+                Case MSG_ID.ID_FDX, MSG_ID.ID_HDX
+                    paint_graph()
+            End Select
+        Finally
+            alreadyHere = False
+        End Try
     End Sub
 
     Private Sub air_MsgReceived() Handles air.MsgReceived
@@ -157,9 +160,13 @@ Public Class FormDiagnostics
         If IsNothing(air) Then Return
 
         msgBytes = air.MsgBytes
+        If msgBytes.Length < 2 Then
+            ' we got something but it is not what is expected
+            Return
+        End If
         byte_h = msgBytes(0)
         byte_l = msgBytes(1)
-        ' Voltage is 16-bit big-endian. A reply shorter than two bytes throws here.
+        ' Voltage is 16-bit big-endian.
         util = CType(256 * byte_h + byte_l, Int32)
         put_label_caption(LabelUantValue, util.ToString(), 50)
     End Sub
@@ -327,6 +334,7 @@ Public Class FormDiagnostics
         For i As Int32 = 0 To horizontalLinesArray.GetUpperBound(0)
             e.Graphics.DrawLine(pen, CType(0, Int32), horizontalLinesArray(i), CType(width, Int32), horizontalLinesArray(i))
         Next i
+        pen.Dispose()
 
     End Sub
     Private Sub PictureBoxGraph_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBoxGraph.Paint
@@ -370,6 +378,7 @@ Public Class FormDiagnostics
                 e.Graphics.DrawLine(pBrush, CType(i * ui, Int32), CType(rectangle.Height - airData.byte512(i) * vi, Int32), CType((i + 1) * ui, Int32), CType(e.ClipRectangle.Height - airData.byte512(i + 1) * vi, Int32))
             End If
         Next
+        pBrush.Dispose()
     End Sub
 
     Private Sub FormDiagnostics_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
@@ -451,6 +460,8 @@ Public Class FormDiagnostics
         Next
         ' After the loop, i is 4, so this draws the last label, without the ms suffix.
         e.Graphics.DrawString(String.Format("{0}", vertex_array(i)), font, blackBrush, CType(text_vertex_x(i), Single), 0)
+        font.Dispose()
+        blackBrush.Dispose()
 
     End Sub
 

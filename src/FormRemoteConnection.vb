@@ -184,11 +184,12 @@ Public Class FormRemoteConnection
                 Exit Sub
             End If
             Dim buff(bytesToRead - 1) As Byte
-            SerialPortReader.Read(buff, 0, bytesToRead)
+            ' Read may return fewer bytes than were pending; only those are forwarded.
+            bytesToRead = SerialPortReader.Read(buff, 0, bytesToRead)
 
             ' send data to remote
             If SerialPortRemote.IsOpen = True Then
-                SerialPortRemote.Write(buff, 0, buff.Length)
+                SerialPortRemote.Write(buff, 0, bytesToRead)
             End If
         Catch ex As Exception
             m_errorText = ex.Message
@@ -202,11 +203,11 @@ Public Class FormRemoteConnection
                 Exit Sub
             End If
             Dim buff(bytesToRead - 1) As Byte
-            SerialPortRemote.Read(buff, 0, bytesToRead)
+            bytesToRead = SerialPortRemote.Read(buff, 0, bytesToRead)
 
             ' send data to readers
             If SerialPortReader.IsOpen = True Then
-                SerialPortReader.Write(buff, 0, buff.Length)
+                SerialPortReader.Write(buff, 0, bytesToRead)
             End If
         Catch ex As Exception
             m_errorText = ex.Message

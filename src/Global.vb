@@ -22,8 +22,10 @@ Public Class [Global]
 #End Region
 
     Public Shared Function LoadImage(ByVal imageName As String) As Bitmap
-        ' If no resource has this name, the stream is Nothing and the Bitmap constructor throws.
-        Return New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("PocketSignature." + imageName))
+        ' Embedded resources are named after the root namespace, which also heads this class's
+        ' namespace. If no resource has this name, the stream is Nothing and the Bitmap constructor
+        ' throws.
+        Return New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(GetType([Global]).Namespace + "." + imageName))
     End Function
 
 End Class

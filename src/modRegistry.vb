@@ -20,6 +20,7 @@ Module modRegistry
             If Not o Is Nothing Then
                 result = remove0(o).Trim
             End If
+            registryKey.Close()
         End If
 
         Return result

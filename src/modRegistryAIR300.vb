@@ -25,12 +25,15 @@ Module modRegistryAIR300
             registryKey.SetValue("DeviceArrayIndex", 0)
             registryKey.SetValue("Dll", "UsbSerial.dll")
             registryKey.SetValue("Prefix", "COM")
+            registryKey.Close()
 
             registryKey = Registry.LocalMachine.CreateSubKey(AIR300_USB_CLIENT_KEY)
             registryKey.SetValue("Dll", "UsbSerial.dll")
+            registryKey.Close()
 
             registryKey = Registry.LocalMachine.CreateSubKey(ABR200_USB_CLIENT_KEY)
             registryKey.SetValue("Dll", "UsbSerial.dll")
+            registryKey.Close()
             Return True
         Catch e As Exception
             MsgBox(e)

@@ -44,6 +44,25 @@ Public Class ReaderFormsTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationAppliedKeepsAnOutputFormatTheListLacks()
+        Const outputFormat As Byte = 50
+        openPort()
+        myRfidReader.SetCfg(outputFormat, 5, False)
+        Dim config As New FormConfig
+        Try
+            config.Show()
+            Assert.Equal(1, AnsweringMessageBoxes(Sub() config.ButtonSetApply.PerformClick()))
+            Dim format As Byte
+            Assert.True(myRfidReader.GetCfg(outputFormat, format))
+            Assert.Equal(5, CInt(format))
+        Finally
+            config.Close()
+            myRfidReader.GetMsg(New Byte() {24})
+            myRfidReader.PortOpen = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AdvancedTagWrittenIsReadBack()
         Dim port As String = UsePortFile()
         loadIniSettings()
