@@ -727,7 +727,7 @@ Partial Public Class Form1
     End Sub
 #End Region 'Clear
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAdvancedTags.Click
+    Private Sub MenuItemAdvancedTags_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAdvancedTags.Click
         showFormAdvancedTags()
     End Sub
 

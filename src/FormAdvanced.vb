@@ -85,14 +85,14 @@ Public Class FormAdvanced
         PanelHexData.Visible = True
     End Sub
 
-    Private Sub frmAdvanced_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub FormAdvanced_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         Dim keyasc As Integer = Asc(e.KeyChar)
         If keyasc = Keys.Escape Then
             If myRfidReader.PortOpen = False Then Me.Close()
         End If
     End Sub
 
-    Private Sub frmAdvanced_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormAdvanced_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         loadTextboxes()
         loadIniSettings()
         ' Setting Checked raises CheckedChanged, which runs setMode and saveIniSettings before the

@@ -196,7 +196,7 @@ Public Class FormSettings
         OnCancel()
     End Sub
 
-    Private Sub ComboBoxWavFiles_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxWavFiles.SelectedIndexChanged
+    Private Sub ComboBoxWavFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxWavFiles.SelectedIndexChanged
         Dim selIndex As Integer = ComboBoxWavFiles.SelectedIndex
         ' A cleared selection gives -1, and the previous filename is kept.
         If selIndex < 0 Then Exit Sub
