@@ -44,8 +44,8 @@ Public Class CFFT
         Dim theta As Double
         Dim ur As Double
         Dim i As Integer
-        Dim m_1 As Integer
-        Dim l1_Renamed As Integer
+        Dim m As Integer
+        Dim stage As Integer
         Dim n2 As Integer = n \ 2
         Dim nu1 As Integer = nu - 1
         Dim ip As Integer
@@ -66,45 +66,45 @@ Public Class CFFT
             wr(i) = Cos(theta)
         Next i
 
-        m_1 = 0
+        m = 0
         ' One butterfly pass per bit. Each pass halves n2 and lowers nu1, so the twiddle index
         ' uses one more bit.
-        For l1_Renamed = 1 To nu
-            Do While (m_1 < n)
+        For stage = 1 To nu
+            Do While (m < n)
                 For i = 1 To n2
-                    ip = bitrev(m_1 >> nu1)
+                    ip = bitrev(m >> nu1)
                     ur = wr(ip)
                     ui = wi(ip)
-                    treal = xreal(m_1 + n2) * ur + ximag(m_1 + n2) * ui
-                    timag = ximag(m_1 + n2) * ur - xreal(m_1 + n2) * ui
-                    xreal(m_1 + n2) = xreal(m_1) - treal
-                    ximag(m_1 + n2) = ximag(m_1) - timag
-                    xreal(m_1) = xreal(m_1) + treal
-                    ximag(m_1) = ximag(m_1) + timag
-                    m_1 = m_1 + 1
+                    treal = xreal(m + n2) * ur + ximag(m + n2) * ui
+                    timag = ximag(m + n2) * ur - xreal(m + n2) * ui
+                    xreal(m + n2) = xreal(m) - treal
+                    ximag(m + n2) = ximag(m) - timag
+                    xreal(m) = xreal(m) + treal
+                    ximag(m) = ximag(m) + timag
+                    m = m + 1
                 Next i
-                m_1 = m_1 + n2
+                m = m + n2
             Loop
-            m_1 = 0
+            m = 0
             nu1 = nu1 - 1
             n2 = n2 \ 2
-        Next l1_Renamed
+        Next stage
 
         ' Rearrange data by bit reversing
-        m_1 = 0
-        ' Results come out in bit-reversed order. Swapping only when ip > m_1 exchanges each pair
+        m = 0
+        ' Results come out in bit-reversed order. Swapping only when ip > m exchanges each pair
         ' once.
-        For m_1 = 0 To n - 1
-            ip = bitrev(m_1)
-            If (ip > m_1) Then
-                treal = xreal(m_1)
-                timag = ximag(m_1)
-                xreal(m_1) = xreal(ip)
-                ximag(m_1) = ximag(ip)
+        For m = 0 To n - 1
+            ip = bitrev(m)
+            If (ip > m) Then
+                treal = xreal(m)
+                timag = ximag(m)
+                xreal(m) = xreal(ip)
+                ximag(m) = ximag(ip)
                 xreal(ip) = treal
                 ximag(ip) = timag
             End If
-        Next m_1
+        Next m
 
         ' The DC term is not doubled. The other bins are doubled to fold in the mirrored negative
         ' frequencies.

@@ -6,8 +6,8 @@ Public Class FormAbout
     Private Function getCopyright() As String
         Dim strCopyright As String = "(c) 2013 Priretra GmbH"
         Try
-            Dim CopyrightAttx As AssemblyCopyrightAttribute = DirectCast(System.Attribute.GetCustomAttribute(System.Reflection.Assembly.GetExecutingAssembly, GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
-            strCopyright = CopyrightAttx.Copyright
+            Dim copyrightAttribute As AssemblyCopyrightAttribute = DirectCast(System.Attribute.GetCustomAttribute(System.Reflection.Assembly.GetExecutingAssembly, GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
+            strCopyright = copyrightAttribute.Copyright
         Catch ex As Exception
 
         End Try

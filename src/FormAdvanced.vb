@@ -54,10 +54,10 @@ Public Class FormAdvanced
     Private Sub loadTextboxes()
         PanelHexData.BackColor = SystemColors.Control
         For idx As Integer = 0 To NUMTEXTBOXES - 1
-            Dim TextBox1_temp As TextBox
+            Dim hexBox As TextBox
             If idx > 0 Then
-                TextBox1_temp = New TextBox()
-                With TextBox1_temp
+                hexBox = New TextBox()
+                With hexBox
                     .Parent = PanelHexData
                     .Parent.Controls.Add(txtHex(idx))
                     .Enabled = False
@@ -70,9 +70,9 @@ Public Class FormAdvanced
             Else
                 ' Box 0 is the designer's TextBox1, which also serves as the template for size and
                 ' origin.
-                TextBox1_temp = TextBox1
+                hexBox = TextBox1
             End If
-            With TextBox1_temp
+            With hexBox
                 .TabIndex = idx
                 .MaxLength = 2
                 AddHandler .GotFocus, New System.EventHandler(AddressOf Me.Texte_GotFocus)
@@ -80,7 +80,7 @@ Public Class FormAdvanced
                 AddHandler .TextChanged, New System.EventHandler(AddressOf Me.Texte_TextChanged)
                 AddHandler .KeyPress, New KeyPressEventHandler(AddressOf Me.Texte_KeyPress)
             End With
-            txtHex(idx) = TextBox1_temp
+            txtHex(idx) = hexBox
         Next
         PanelHexData.Visible = True
     End Sub
@@ -114,22 +114,22 @@ Public Class FormAdvanced
 
     'Handles when textbox gets focus and selects its text
     Private Sub Texte_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim TextBox1_temp As TextBox = CType(sender, TextBox)
-        TextBox1_temp.SelectAll()
+        Dim hexBox As TextBox = CType(sender, TextBox)
+        hexBox.SelectAll()
     End Sub
 
     Private Sub Texte_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' While TextBoxTagData has focus, showTxtHex refills the boxes, so focus must not jump
         ' from box to box.
         If bEditText Then Exit Sub
-        Dim TextBox1_temp As TextBox = CType(sender, TextBox)
+        Dim hexBox As TextBox = CType(sender, TextBox)
         ' Focus moves on only after both hex digits of a byte are entered.
-        If TextBox1_temp.Text.Length < 2 Then Exit Sub
+        If hexBox.Text.Length < 2 Then Exit Sub
         Dim curIdx As Integer = -1
         ' The loop stops before the last box so that curIdx + 1 stays inside the array. Filling
         ' the last box does not move focus.
         For idx As Integer = LBound(txtHex) To UBound(txtHex) - 1
-            If TextBox1_temp Is txtHex(idx) Then
+            If hexBox Is txtHex(idx) Then
                 curIdx = idx
                 Exit For
             End If
@@ -168,12 +168,12 @@ Public Class FormAdvanced
     End Sub
 
     Private Sub txtHex_enable()
-        For iTB2 As Integer = LBound(txtHex) To UBound(txtHex)
-            txtHex(iTB2).Enabled = True
+        For idxBox As Integer = LBound(txtHex) To UBound(txtHex)
+            txtHex(idxBox).Enabled = True
             ' When tagType is 0, only boxes 0 to 39 are shown, because UBound is 47 and 47 - 7 =
             ' 40. Otherwise all 48 are shown.
-            txtHex(iTB2).Visible = iTB2 < UBound(txtHex) - 7 Or myTag.tagType <> 0
-        Next iTB2
+            txtHex(idxBox).Visible = idxBox < UBound(txtHex) - 7 Or myTag.tagType <> 0
+        Next idxBox
         PanelHexData.Enabled = True
     End Sub
 
@@ -200,15 +200,15 @@ Public Class FormAdvanced
 
     'Handles when textbox text loses focus and makes text uppercase
     Private Sub Texte_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim TextBox1_temp As TextBox = CType(sender, TextBox)
-        TextBox1_temp.Text = TextBox1_temp.Text.ToUpper()
+        Dim hexBox As TextBox = CType(sender, TextBox)
+        hexBox.Text = hexBox.Text.ToUpper()
     End Sub
 
     Private Sub textToTxtHex(ByVal idxStart As Integer, ByVal idxLast As Integer)
         Dim writeval As Byte
         Dim idxText As Integer = 0
         Dim str As String = TextBoxTagData.Text
-        For iTB1 As Integer = idxStart To idxLast
+        For idxBox As Integer = idxStart To idxLast
             If idxText < str.Length Then
                 ' Each character's code becomes one byte. Boxes past the end of the text are
                 ' filled with 00.
@@ -216,9 +216,9 @@ Public Class FormAdvanced
             Else
                 writeval = 0
             End If
-            txtHex(iTB1).Text = strByteHex(writeval)
+            txtHex(idxBox).Text = strByteHex(writeval)
             idxText += 1
-        Next iTB1
+        Next idxBox
     End Sub
 
     Private Sub showTxtHex()
@@ -262,9 +262,9 @@ Public Class FormAdvanced
     Private Sub clearAll()
         PanelHexData.Visible = False
         TextBoxTagData.Text = ""
-        For iTB3 As Integer = LBound(txtHex) To UBound(txtHex)
-            txtHex(iTB3).Text = ""
-        Next iTB3
+        For idxBox As Integer = LBound(txtHex) To UBound(txtHex)
+            txtHex(idxBox).Text = ""
+        Next idxBox
         PanelHexData.Visible = True
     End Sub
 

@@ -155,7 +155,7 @@ Public Class FormDiagnostics
     Private Sub paint_Uant()
         Dim byte_l, byte_h As Byte
         Dim msgBytes() As Byte
-        Dim util As Int32
+        Dim uant As Int32
 
         If IsNothing(air) Then Return
 
@@ -167,8 +167,8 @@ Public Class FormDiagnostics
         byte_h = msgBytes(0)
         byte_l = msgBytes(1)
         ' Voltage is 16-bit big-endian.
-        util = CType(256 * byte_h + byte_l, Int32)
-        put_label_caption(LabelUantValue, util.ToString(), 50)
+        uant = CType(256 * byte_h + byte_l, Int32)
+        put_label_caption(LabelUantValue, uant.ToString(), 50)
     End Sub
     Private Sub paint_xAxis()
 
@@ -341,7 +341,7 @@ Public Class FormDiagnostics
 
         Dim y1, y2 As Int32
         Dim ui, vi As Double
-        Dim pBrush As Pen
+        Dim pen As Pen
         Dim uBound As Int32
         Dim rectangle As Rectangle
 
@@ -354,7 +354,7 @@ Public Class FormDiagnostics
         ui = CType(Me.PictureBoxGraph.Width / uBound, Double)
         rectangle = e.ClipRectangle
         vi = CType(rectangle.Height / 256, Double)
-        pBrush = New Pen(System.Drawing.SystemColors.WindowText)
+        pen = New Pen(System.Drawing.SystemColors.WindowText)
         For i As Int32 = 0 To uBound - 1
             If Me.whatToGet = what_to_get.get_hdx Then
 
@@ -369,16 +369,16 @@ Public Class FormDiagnostics
                 y1 -= 63 : y2 -= 63     ' center graph around zero line
                 y1 = CType((y1 * 33 / 64) + 13, Int32)
                 y2 = CType((y2 * 33 / 64) + 13, Int32)
-                e.Graphics.DrawLine(pBrush, CType(i * ui, Int32), CType(y1 * vi, Int32), CType((i + 1) * ui, Int32), CType(y2 * vi, Int32))
+                e.Graphics.DrawLine(pen, CType(i * ui, Int32), CType(y1 * vi, Int32), CType((i + 1) * ui, Int32), CType(y2 * vi, Int32))
 
             Else
                 rectangle = e.ClipRectangle
                 ' Other modes are flipped: 0 sits at the bottom and 255 near the top, on a scale
                 ' of height / 256.
-                e.Graphics.DrawLine(pBrush, CType(i * ui, Int32), CType(rectangle.Height - airData.byte512(i) * vi, Int32), CType((i + 1) * ui, Int32), CType(e.ClipRectangle.Height - airData.byte512(i + 1) * vi, Int32))
+                e.Graphics.DrawLine(pen, CType(i * ui, Int32), CType(rectangle.Height - airData.byte512(i) * vi, Int32), CType((i + 1) * ui, Int32), CType(e.ClipRectangle.Height - airData.byte512(i + 1) * vi, Int32))
             End If
         Next
-        pBrush.Dispose()
+        pen.Dispose()
     End Sub
 
     Private Sub FormDiagnostics_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
