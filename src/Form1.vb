@@ -14,11 +14,10 @@ Partial Public Class Form1
         ' Form1_Load) counts as an already running instance. That instance is brought to the front
         ' and this one quits.
         If isWindowsCE() Then
-            Dim ourPrevWindow As IntPtr = New IntPtr(0)
             Dim ourAppWindow As IntPtr = Api.FindWindow(Nothing, appTitleAndVersion())
 
             ' A zero handle from FindWindow means no such window was found.
-            If ourAppWindow.Equals(ourPrevWindow) Then
+            If ourAppWindow.Equals(IntPtr.Zero) Then
                 Application.Run(New Form1)
             Else
                 Api.SetForegroundWindow(ourAppWindow)
@@ -314,9 +313,8 @@ Partial Public Class Form1
 
                 Return bresult
             End If
-            ' Nothing in a Boolean function returns False. This path is taken when the reader did
-            ' not answer.
-            Return Nothing
+            ' This path is taken when the reader did not answer.
+            Return False
         End If
 
         Return bresult
@@ -992,7 +990,6 @@ Partial Public Class Form1
         ' returns at once. Every control update in myTagdataReceivedHandler therefore runs on the
         ' thread that owns the form, in arrival order.
         Me.BeginInvoke(New Agrident.RFIDReader.TagdataReceivedEventHandler(AddressOf myTagdataReceivedHandler), New Object() {tagInfo})
-        Return
 
     End Sub
 #End Region

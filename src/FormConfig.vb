@@ -53,10 +53,9 @@ Public Class FormConfig
     ' get the CONFIGURATION structure
     ' returns true if success, cfg with just version if false
     Private Function GetCfg() As Boolean
-        Dim tmp As CONFIGURATION
         ' Assigning a fresh structure resets every field, so valid is False and no value from an
         ' earlier read survives a failed one.
-        cfg = tmp ' clear
+        cfg = New CONFIGURATION ' clear
         If myRfidReader.GetVersion(cfg.version) = False Then
             Return False
         End If

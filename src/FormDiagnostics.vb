@@ -167,14 +167,14 @@ Public Class FormDiagnostics
         byte_h = msgBytes(0)
         byte_l = msgBytes(1)
         ' Voltage is 16-bit big-endian.
-        uant = CType(256 * byte_h + byte_l, Int32)
+        uant = 256 * byte_h + byte_l
         put_label_caption(LabelUantValue, uant.ToString(), 50)
     End Sub
     Private Sub paint_xAxis()
 
         ' For example, zoom 9 gives 134.2 / 10 = 13.42 kHz, and 512 samples then span about 38.15
         ' ms.
-        sampleFrequency = 134.2 / CType(1 + m_zoom, Double)
+        sampleFrequency = 134.2 / (1 + m_zoom)
         sampleDuration = 512 / sampleFrequency    ' miliseconds
         PictureBoxXAxis.Invalidate()
     End Sub
@@ -281,10 +281,8 @@ Public Class FormDiagnostics
         Next i
     End Sub
     Private Sub updateGUI()
-        Dim radioButton As Boolean = True
-
         ' This is the Select Case True pattern: the first Case whose value is True is taken.
-        Select Case radioButton
+        Select Case True
             Case RadioButtonUANT.Checked
                 PanelGraph.Visible = False
                 PanelUant.Visible = True
@@ -300,7 +298,7 @@ Public Class FormDiagnostics
         End Select
 
         LabelDelay.Text = String.Format("&Delay: {0} ms", m_delay)
-        LabelFrequency.Text = String.Format("F(&sample): {0:0.0} kHz", 134.2 / CType(1 + m_zoom, Double))
+        LabelFrequency.Text = String.Format("F(&sample): {0:0.0} kHz", 134.2 / (1 + m_zoom))
 
         paint_xAxis()
 
@@ -309,7 +307,7 @@ Public Class FormDiagnostics
     Private Sub drawGrid(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal width As Single)
         ' lijevo desno
         Dim pen As New Pen(Color.Red)
-        Dim step_x, x, y As Double
+        Dim step_x, x As Double
         Dim horizontalLinesArray() As Int32
 
         x = width / 4
@@ -319,7 +317,7 @@ Public Class FormDiagnostics
             If step_x >= width Then
                 step_x = width - 1
             End If
-            e.Graphics.DrawLine(pen, CType(step_x, Int32), CType(0, Int32), CType(step_x, Int32), e.ClipRectangle.Height)
+            e.Graphics.DrawLine(pen, CType(step_x, Int32), 0, CType(step_x, Int32), e.ClipRectangle.Height)
         Next i
         '
         ' Grid 3.3 / 32 in millivolts
@@ -332,7 +330,7 @@ Public Class FormDiagnostics
         horizontalLinesArray(3) = CType(e.ClipRectangle.Height - 3.0 * step_x, Int32)
         horizontalLinesArray(4) = 0
         For i As Int32 = 0 To horizontalLinesArray.GetUpperBound(0)
-            e.Graphics.DrawLine(pen, CType(0, Int32), horizontalLinesArray(i), CType(width, Int32), horizontalLinesArray(i))
+            e.Graphics.DrawLine(pen, 0, horizontalLinesArray(i), CType(width, Int32), horizontalLinesArray(i))
         Next i
         pen.Dispose()
 
@@ -345,24 +343,24 @@ Public Class FormDiagnostics
         Dim uBound As Int32
         Dim rectangle As Rectangle
 
-        drawGrid(e, CType(Me.PictureBoxGraph.Width, Single))
+        drawGrid(e, Me.PictureBoxGraph.Width)
 
         If airData.byte512 Is Nothing Then Return
 
         uBound = airData.byte512.GetUpperBound(0)
         ' uBound is 511 for 512 samples, so point i + 1 = 511 lands at the right edge.
-        ui = CType(Me.PictureBoxGraph.Width / uBound, Double)
+        ui = Me.PictureBoxGraph.Width / uBound
         rectangle = e.ClipRectangle
-        vi = CType(rectangle.Height / 256, Double)
+        vi = rectangle.Height / 256
         pen = New Pen(System.Drawing.SystemColors.WindowText)
         For i As Int32 = 0 To uBound - 1
             If Me.whatToGet = what_to_get.get_hdx Then
 
                 rectangle = e.ClipRectangle
-                vi = CType(rectangle.Height / 33, Double)
+                vi = rectangle.Height / 33
 
-                y1 = CType(airData.byte512(i), Int32)
-                y2 = CType(airData.byte512(i + 1), Int32)
+                y1 = airData.byte512(i)
+                y2 = airData.byte512(i + 1)
                 ' HDX samples are shifted and scaled into 33 units from the top. For example, a
                 ' raw 63 becomes 13, drawn at 13/33 of the height. This branch is not flipped, so
                 ' larger values are drawn lower.
@@ -389,8 +387,8 @@ Public Class FormDiagnostics
         zoom = CType(System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height / 320, Int32)
 
         With PanelGraph
-            .Top = CType(5 * zoom, Int32)
-            .Left = CType(5 * zoom, Int32)
+            .Top = 5 * zoom
+            .Left = 5 * zoom
             .Width = 230 * zoom
             .Height = 130 * zoom
         End With
@@ -456,10 +454,10 @@ Public Class FormDiagnostics
         text_vertex_x(4) = 4 * spaceX - 18 * zoom
 
         For i = 0 To vertex_array.GetUpperBound(0) - 1
-            e.Graphics.DrawString(String.Format("{0} ms", vertex_array(i)), font, blackBrush, CType(text_vertex_x(i), Single), 0)
+            e.Graphics.DrawString(String.Format("{0} ms", vertex_array(i)), font, blackBrush, text_vertex_x(i), 0)
         Next
         ' After the loop, i is 4, so this draws the last label, without the ms suffix.
-        e.Graphics.DrawString(String.Format("{0}", vertex_array(i)), font, blackBrush, CType(text_vertex_x(i), Single), 0)
+        e.Graphics.DrawString(String.Format("{0}", vertex_array(i)), font, blackBrush, text_vertex_x(i), 0)
         font.Dispose()
         blackBrush.Dispose()
 

@@ -128,8 +128,7 @@ Public Class FormRemoteConnection
     ' keyboard key
     ' ************
     Private Sub FormRemoteConnection_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim keyCode As Keys = e.KeyCode
-        Select Case keyCode
+        Select Case e.KeyCode
             Case Keys.Escape : closeMe()
         End Select
     End Sub

@@ -34,7 +34,7 @@ Module IsoTags
         ' The last 12 hex digits hold a 10-bit country code above a 38-bit tag number.
         ' 274877906943 is 2^38-1.
         h16 = Hex2Dec(Right(hex16, 12))
-        CountryCode = Int(System.Convert.ToInt64(h16) >> 38)
+        CountryCode = System.Convert.ToInt64(h16) >> 38
         TagNumber = System.Convert.ToInt64(h16) And 274877906943
 
     End Sub

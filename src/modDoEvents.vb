@@ -54,7 +54,7 @@ Module modDoEvents
         ' Window 0 and range 0..0 take any message for this thread, and flag 1 removes it. One
         ' message is handled per call, and an empty queue sleeps 1 ms so polling loops yield the
         ' CPU.
-        If PeekMessage(winMsg, CType(0, IntPtr), 0, 0, 1) = True Then
+        If PeekMessage(winMsg, IntPtr.Zero, 0, 0, 1) = True Then
             TranslateMessage(winMsg)
             DispatchMessage(winMsg)
         Else

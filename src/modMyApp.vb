@@ -17,9 +17,6 @@ Module modMyApp
         Dim ver As System.Version = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
 
         GetVersionString = ver.Major.ToString & "." & ver.Minor.ToString
-
-
-        ver = Nothing
     End Function
 
     Public Function GetVersionString2() As String
@@ -29,7 +26,6 @@ Module modMyApp
         If ver.Build > 0 Then
             GetVersionString2 &= "." & ver.Build.ToString
         End If
-        ver = Nothing
     End Function
 
     Public Function GetProgName() As String

@@ -71,9 +71,7 @@ Module modTagnumberFormat
         ' The country code is the 10 bits above bit 38, up to 1023. The tag number is the low 38
         ' bits, up to 274877906943, which is 12 digits.
         Dim u64Indicator As UInt64 = (u64Val >> 38) And CType(&H3FF, UInt64)
-        Dim u64ConstantTagnumber As UInt64 = (CType(&H3FFFFFFFFF, UInt64))
-        Dim u64Tagnumber As UInt64 = u64Val
-        u64Tagnumber = u64Tagnumber And u64ConstantTagnumber
+        Dim u64Tagnumber As UInt64 = u64Val And CType(&H3FFFFFFFFF, UInt64)
 
         'depending on the format
         Select Case tagNumberFormat
@@ -107,9 +105,7 @@ Module modTagnumberFormat
         Dim u64Val As UInt64 = strHexToInt64(strHex)
 
         Dim u64Indicator As UInt64 = (u64Val >> 38) And CType(&H3FF, UInt64)
-        Dim u64ConstantTagnumber As UInt64 = (CType(&H3FFFFFFFFF, UInt64))
-        Dim u64Tagnumber As UInt64 = u64Val
-        u64Tagnumber = u64Tagnumber And u64ConstantTagnumber
+        Dim u64Tagnumber As UInt64 = u64Val And CType(&H3FFFFFFFFF, UInt64)
 
         'get first 4 hex digits
         Dim uIs24631Flag As Integer = CInt((u64Val >> 48) And CType(&HFFFF, UInt64))
@@ -143,13 +139,9 @@ Module modTagnumberFormat
     ''' input throws.
     ''' </summary>
     Private Function strHexToInt64(ByVal strHex As String) As UInt64
-        Dim u64Val As UInt64
-
-        Dim iLen As Integer = strHex.Length
-        If (iLen > 16) Then
+        If (strHex.Length > 16) Then
             strHex = Left(strHex, 16)
         End If
-        u64Val = UInt64.Parse(strHex, System.Globalization.NumberStyles.HexNumber)
-        Return u64Val
+        Return UInt64.Parse(strHex, System.Globalization.NumberStyles.HexNumber)
     End Function
 End Module

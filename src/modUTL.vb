@@ -14,7 +14,7 @@ Module modUTL
     Sub readBeep()
         ' &H20001 combines SND_FILENAME and SND_ASYNC, so the file plays without blocking the
         ' caller.
-        WCE_PlaySound(readBeepWavFilename, IntPtr.Zero, Fix(&H20001))
+        WCE_PlaySound(readBeepWavFilename, IntPtr.Zero, &H20001)
     End Sub
 
     ''' <summary>

@@ -74,16 +74,11 @@ Public Class utl
 #Region "Methoden"
     Public Shared Function GetVersionString() As String
         Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly.GetName().Version()
-        Dim Str As String = ver.Major.ToString + "." + ver.Minor.ToString
-
-        ver = Nothing
-        Return Str
+        Return ver.Major.ToString + "." + ver.Minor.ToString
     End Function
 
     Public Shared Function GetProgName() As String
-        Dim Name As String = System.Reflection.Assembly.GetExecutingAssembly.GetName().Name
-
-        Return Name
+        Return System.Reflection.Assembly.GetExecutingAssembly.GetName().Name
     End Function
 
     ''' <summary>
