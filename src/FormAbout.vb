@@ -26,7 +26,7 @@ Public Class FormAbout
     End Sub
 
     Private Sub FormAbout_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim strAppTitle As String = "Air300Demo"
+        Dim strAppTitle As String = myAppTitle
         Me.Text = "About " + strAppTitle
 
         Me.LabelAppTitle.Text = strAppTitle

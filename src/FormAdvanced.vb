@@ -443,12 +443,12 @@ Public Class FormAdvanced
         ' Settings are read and saved only on Windows CE. Elsewhere tagType keeps the structure
         ' default of 0.
         If isWindowsCE() = False Then Exit Sub
-        myTag.init([Global].Settings.GetInt("AdvancedTagType"))
+        myTag.init([Global].Settings.GetInt(SettingKeys.AdvancedTagType))
     End Sub
 
     Private Sub saveIniSettings()
         If isWindowsCE() = False Then Exit Sub
-        [Global].Settings.SetValue("AdvancedTagType", myTag.tagType)
+        [Global].Settings.SetValue(SettingKeys.AdvancedTagType, myTag.tagType)
     End Sub
 
 #End Region

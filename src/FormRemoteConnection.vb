@@ -299,10 +299,10 @@ Public Class FormRemoteConnection
     ' load remoteConnect Setting
     ' **************************
     Private Sub loadRemoteConnectionSettings()
-        m_remotePortName = [Global].Settings.GetString("RemoteComPortName")
+        m_remotePortName = [Global].Settings.GetString(SettingKeys.RemoteComPortName)
     End Sub
     Private Sub saveRemoteConnectionSettings()
-        [Global].Settings.SetValue("RemoteComPortName", m_remotePortName)
+        [Global].Settings.SetValue(SettingKeys.RemoteComPortName, m_remotePortName)
     End Sub
 
     ' *********

@@ -40,14 +40,14 @@ Module modGlobal
         ' An exception stops at the failing key. Earlier values are already loaded, and later ones
         ' keep their current values.
         Try
-            tagDisplayFormat = [Global].Settings.GetInt("TagDisplayFormat")
-            beepOnRead = [Global].Settings.GetInt("BeepOnRead")
-            comPortName = [Global].Settings.GetString("ComPortName")
+            tagDisplayFormat = [Global].Settings.GetInt(SettingKeys.TagDisplayFormat)
+            beepOnRead = [Global].Settings.GetInt(SettingKeys.BeepOnRead)
+            comPortName = [Global].Settings.GetString(SettingKeys.ComPortName)
             myRfidReader.PortName = comPortName
-            readBeepWavFilename = [Global].Settings.GetString("BeepWav")
-            showWarnings = [Global].Settings.GetInt("ShowWarnings")
+            readBeepWavFilename = [Global].Settings.GetString(SettingKeys.BeepWav)
+            showWarnings = [Global].Settings.GetInt(SettingKeys.ShowWarnings)
             ' Any stored value other than 0 or 1 leaves displayMode unchanged.
-            Select Case [Global].Settings.GetInt("DisplayMode")
+            Select Case [Global].Settings.GetInt(SettingKeys.DisplayMode)
                 Case 0
                     displayMode = displayModeValues.SINGLEREAD
                 Case 1
@@ -62,12 +62,12 @@ Module modGlobal
     Public Sub saveIniSettings()
         ' A failure stops the remaining keys from being written.
         Try
-            [Global].Settings.SetValue("TagDisplayFormat", tagDisplayFormat)
-            [Global].Settings.SetValue("BeepOnRead", beepOnRead)
-            [Global].Settings.SetValue("ComPortName", comPortName)
-            [Global].Settings.SetValue("BeepWav", readBeepWavFilename)
-            [Global].Settings.SetValue("ShowWarnings", showWarnings)
-            [Global].Settings.SetValue("DisplayMode", CInt(displayMode))
+            [Global].Settings.SetValue(SettingKeys.TagDisplayFormat, tagDisplayFormat)
+            [Global].Settings.SetValue(SettingKeys.BeepOnRead, beepOnRead)
+            [Global].Settings.SetValue(SettingKeys.ComPortName, comPortName)
+            [Global].Settings.SetValue(SettingKeys.BeepWav, readBeepWavFilename)
+            [Global].Settings.SetValue(SettingKeys.ShowWarnings, showWarnings)
+            [Global].Settings.SetValue(SettingKeys.DisplayMode, CInt(displayMode))
         Catch ex As System.Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "saveIniSettings")
         End Try
