@@ -10,11 +10,11 @@ Module IsoTags
     ''' "1F" gives 15 + 1*16 = 31.
     ''' </summary>
     Private Function Hex2Dec(ByVal HexString$) As Decimal
-        Dim dHexChar As Integer     ' A Tag Character
+        Dim digitPos As Integer     ' position from the right
         Dim Dec As Decimal          ' To Store Dec
-        For dHexChar = 0 To Len(HexString) - 1
-            Dec = Dec + Val("&h" & Mid(HexString, Len(HexString) - dHexChar, 1)) * 16 ^ dHexChar
-        Next dHexChar
+        For digitPos = 0 To Len(HexString) - 1
+            Dec = Dec + Val("&h" & Mid(HexString, Len(HexString) - digitPos, 1)) * 16 ^ digitPos
+        Next digitPos
         Hex2Dec = Dec
     End Function
 

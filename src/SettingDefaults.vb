@@ -8,9 +8,4 @@ Public Class SettingDefaults
                                         {SettingKeys.BeepOnRead, "0"}, {SettingKeys.ShowWarnings, "1"}, {SettingKeys.DisplayMode, "0"}, _
                                         {SettingKeys.RemoteComPortName, "COM7"}, {SettingKeys.ComPortName, DEFAULT_PORTNAME}, {SettingKeys.Baudrate, "9600"}}
 
-
-    Public Sub New()
-        MyBase.New()
-    End Sub
-
 End Class

@@ -13,8 +13,4 @@ Public Class SettingKeys
     Public Const RemoteComPortName As String = "RemoteComPortName"
     Public Const DisplayMode As String = "DisplayMode"
 
-    Public Sub New()
-        MyBase.New()
-    End Sub
-
 End Class
