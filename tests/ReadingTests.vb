@@ -12,8 +12,8 @@ Public Class ReadingTests
     ''' </summary>
     Private Function startReading(ByRef port As String, Optional ByVal taglist As Boolean = True) As Form1
         port = UsePortFile()
-        [Global].Settings.SetValue("TagDisplayFormat", 3)
-        [Global].Settings.SetValue("ShowWarnings", 1)
+        [Global].Settings.SetValue(SettingKeys.TagDisplayFormat, 3)
+        [Global].Settings.SetValue(SettingKeys.ShowWarnings, 1)
         Dim form As New Form1
         form.Show()
         If taglist Then
@@ -108,7 +108,7 @@ Public Class ReadingTests
 
     <Fact>
     Public Sub MissingPortFileFailsToOpenThePort()
-        [Global].Settings.SetValue("ComPortName", Path.Combine(Path.GetTempPath(), "no such port"))
+        [Global].Settings.SetValue(SettingKeys.ComPortName, Path.Combine(Path.GetTempPath(), "no such port"))
         Dim form As New Form1
         form.Show()
         Try

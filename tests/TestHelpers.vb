@@ -5,7 +5,7 @@ Module TestHelpers
     ''' </summary>
     Public Function UsePortFile() As String
         Dim port As String = Path.GetTempFileName()
-        [Global].Settings.SetValue("ComPortName", port)
+        [Global].Settings.SetValue(SettingKeys.ComPortName, port)
         Return port
     End Function
 
